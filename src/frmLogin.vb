@@ -127,6 +127,7 @@ Public Class frmLogin
                 If newVT.ErrorMessage.Length > 0 Then
                     MsgBox("Could not save the Verification text. Reason: " & newVT.ErrorMessage)
                     Application.ExitThread()
+                    Exit Function
                 End If
 
                 My.Settings.savedPW = "Yes"

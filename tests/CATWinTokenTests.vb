@@ -10,7 +10,7 @@ Public Class CATWinTokenTests
     End Function
 
     <Fact>
-    Public Sub LoginShowsRetypeRowOnlyAtFirstStart()
+    Public Sub LoginAtFirstStart()
         For Each saved As String In {"", "Yes"}
             CATWinToken.My.Settings.savedPW = saved
             Using login As New frmLogin
@@ -18,6 +18,31 @@ Public Class CATWinTokenTests
                 Assert.Equal(saved = "", login.RPW_Txt.Visible)
             End Using
         Next
+
+        'a verification text that can't be saved leaves the first start to be done again
+        Dim db As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(db, "not a database")
+        Dim connection As Object = CATWinToken.My.Settings("DbConnectionString")
+        CATWinToken.My.Settings("DbConnectionString") = "Data Source=" & db
+        CATWinToken.My.Settings.savedPW = ""
+        FirstAccount = "site=mybank&account=alice&sd=12345&vt=my verification"
+        'accepts the verification text and the message
+        Dim answer As New Timer With {.Interval = 300, .Enabled = True}
+        AddHandler answer.Tick, Sub() Application.OpenForms(Application.OpenForms.Count - 1).DialogResult = DialogResult.OK
+        Dim loggedIn As Boolean
+        Using login As New frmLogin
+            login.Show()
+            login.PW_Txt.Text = "abcd"
+            login.RPW_Txt.Text = "abcd"
+            login.CheckNewAccount()
+            loggedIn = login.CheckPW()
+        End Using
+        answer.Dispose()
+        CATWinToken.My.Settings("DbConnectionString") = connection
+        IO.File.Delete(db)
+        FirstAccount = ""
+        Assert.False(loggedIn)
+        Assert.Equal("", CATWinToken.My.Settings.savedPW)
     End Sub
 
     <Fact>
