@@ -164,7 +164,7 @@ Public Class frmLogin
     End Sub
 
     Private Sub PW_Txt_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles PW_Txt.KeyPress
-        If Asc(e.KeyChar.ToString) = 13 Then
+        If e.KeyChar = ControlChars.Cr Then
             'process Enter as Click OK
             If PW_Txt.Text.Length >= 4 Then
                 OK_PB_Click(sender, e)
